@@ -1,0 +1,39 @@
+# Sourced by start.sh and test.sh: installs what the machine lacks, builds, starts and stops the services.
+set -euo pipefail
+root=$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)
+data=$root/.data
+db_port=54320
+pg=/usr/lib/postgresql/15/bin
+
+install_missing() {
+    local need=()
+    command -v mono >/dev/null || need+=(mono-complete)
+    [ -x $pg/initdb ] || need+=(postgresql-15)
+    if ((${#need[@]})); then
+        apt-get update -qq
+        DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
+    fi
+}
+
+build() {
+    dotnet build "$root/src/App.vbproj" -nologo -v q
+}
+
+# start_db DIR: starts the cluster in DIR on the loopback port, creating it with the schema when new.
+start_db() {
+    local dir=$1 new=
+    if [ ! -f "$dir/PG_VERSION" ]; then
+        mkdir -p "$dir" && chown postgres "$dir" && chmod 700 "$dir"
+        runuser -u postgres -- $pg/initdb -D "$dir" -A trust -U postgres >/dev/null
+        new=1
+    fi
+    runuser -u postgres -- $pg/pg_ctl -D "$dir" -o "-h 127.0.0.1 -p $db_port -k /tmp" -l "$dir/server.log" -w start >/dev/null
+    if [ -n "$new" ]; then
+        $pg/createdb -h 127.0.0.1 -p $db_port -U postgres cas
+        $pg/psql -q -v ON_ERROR_STOP=1 -h 127.0.0.1 -p $db_port -U postgres -d cas -f "$root/src/App_Data/schema.sql"
+    fi
+}
+
+stop_db() {
+    runuser -u postgres -- $pg/pg_ctl -D "$1" -m fast stop >/dev/null 2>&1 || true
+}

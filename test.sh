@@ -1,0 +1,10 @@
+#!/usr/bin/env bash
+# Builds and runs the tests against a throwaway PostgreSQL cluster, and stops what it started.
+source "$(dirname "$0")/setup.sh"
+install_missing
+stop_db "$data/pg"
+tmp=$(mktemp -d) && chmod 755 "$tmp"
+trap 'stop_db "$tmp/pg"; rm -rf "$tmp"' EXIT
+start_db "$tmp/pg"
+build
+dotnet test "$root/tests/App.Tests.vbproj" -nologo
