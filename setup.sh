@@ -4,11 +4,16 @@ root=$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)
 data=$root/.data
 db_port=54320
 pg=/usr/lib/postgresql/15/bin
+page_url=http://127.0.0.1:8080/Billing/PendingBillRefund.aspx
 
 install_missing() {
     local need=()
     command -v mono >/dev/null || need+=(mono-complete)
     [ -x $pg/initdb ] || need+=(postgresql-15)
+    command -v fastcgi-mono-server4 >/dev/null || need+=(mono-fastcgi-server4)
+    command -v nginx >/dev/null || need+=(nginx-light)
+    command -v llvm-windres-14 >/dev/null || need+=(llvm-14)
+    command -v curl >/dev/null || need+=(curl)
     if ((${#need[@]})); then
         apt-get update -qq
         DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
@@ -36,4 +41,24 @@ start_db() {
 
 stop_db() {
     runuser -u postgres -- $pg/pg_ctl -D "$1" -m fast stop >/dev/null 2>&1 || true
+}
+
+# start_site: fastcgi-mono-server4 serving src/, behind nginx, both on loopback; waits for the page.
+start_site() {
+    mkdir -p "$data/nginx/tmp"
+    fastcgi-mono-server4 /applications=/:"$root/src" /socket=tcp:127.0.0.1:9001 >"$data/fastcgi.log" 2>&1 &
+    echo $! >"$data/fastcgi.pid"
+    nginx -p "$data/nginx/" -c "$root/nginx.conf"
+    for _ in $(seq 60); do
+        curl -sf -o /dev/null "$page_url" && return
+        sleep 1
+    done
+    echo "the page did not answer: see $data/fastcgi.log" >&2
+    return 1
+}
+
+stop_site() {
+    [ -f "$data/nginx/nginx.pid" ] && nginx -p "$data/nginx/" -c "$root/nginx.conf" -s stop 2>/dev/null || true
+    [ -f "$data/fastcgi.pid" ] && kill "$(cat "$data/fastcgi.pid")" 2>/dev/null || true
+    rm -f "$data/fastcgi.pid"
 }

@@ -24,7 +24,7 @@ Module TestDb
     Sub AddRequest(ByVal strHoCode As String, ByVal strOutlet As String, ByVal strSlNo As String, ByVal strPtNo As String, ByVal strPtName As String,
                    ByVal dtRefund As Date, Optional ByVal strApproved As String = "N", Optional ByVal strCancel As String = "N", Optional ByVal strPhoto As String = Nothing)
         Scalar("INSERT INTO PATIENT VALUES (@p0, @p1, @p2) ON CONFLICT DO NOTHING", strPtNo, strPtName, strPhoto)
-        Scalar("INSERT INTO BILLMAST VALUES (@p0, @p1, 'C', @p2)", "B" & strSlNo, strPtNo, dtRefund)
+        Scalar("INSERT INTO BILLMAST VALUES (@p0, @p1, 'C', @p2) ON CONFLICT DO NOTHING", "B" & strSlNo, strPtNo, dtRefund)
         Scalar("INSERT INTO USERMAST VALUES ('U1', 'Clerk One') ON CONFLICT DO NOTHING")
         Scalar("INSERT INTO REFUNDREQMAST (RRC_SLNO, HO_CODE, OU_CODE, PT_NO, BM_NO, US_CODE, RFD_DATE, RFC_REFPAYMODE, RFC_REMARKS, RFC_APPROVED, RFC_CANCEL) " &
                "VALUES (@p0, @p1, @p2, @p3, @p4, 'U1', @p5, 'CASH', 'refund ' || @p0, @p6, @p7)",

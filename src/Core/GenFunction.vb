@@ -29,7 +29,7 @@ Namespace Cylaza.Sysatro.CAS.Core
         End Sub
 
         Public Sub AddToLogFile(ByVal strMessage As String, ByVal ex As Exception, ByVal strText1 As String, ByVal strText2 As String)
-            Dim strFolder As String = System.Configuration.ConfigurationManager.AppSettings("LogFolder")
+            Dim strFolder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, System.Configuration.ConfigurationManager.AppSettings("LogFolder"))
             Directory.CreateDirectory(strFolder)
             Dim strLog As String = DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture) & " " & strMessage & Environment.NewLine
             If ex IsNot Nothing Then
