@@ -6,14 +6,13 @@ db_port=54320
 pg=/usr/lib/postgresql/15/bin
 page_url=http://127.0.0.1:8080/Billing/PendingBillRefund.aspx
 
+# install_missing [COMMAND:PACKAGE ...]: installs the packages whose commands the machine lacks.
 install_missing() {
-    local need=()
-    command -v mono >/dev/null || need+=(mono-complete)
-    [ -x $pg/initdb ] || need+=(postgresql-15)
-    command -v fastcgi-mono-server4 >/dev/null || need+=(mono-fastcgi-server4)
-    command -v nginx >/dev/null || need+=(nginx-light)
-    command -v llvm-windres-14 >/dev/null || need+=(llvm-14)
-    command -v curl >/dev/null || need+=(curl)
+    local need=() pair
+    for pair in mono:mono-complete $pg/initdb:postgresql-15 fastcgi-mono-server4:mono-fastcgi-server4 \
+        nginx:nginx-light llvm-windres-14:llvm-14 curl:curl npm:npm "$@"; do
+        command -v "${pair%%:*}" >/dev/null || need+=("${pair#*:}")
+    done
     if ((${#need[@]})); then
         apt-get update -qq
         DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
@@ -21,6 +20,7 @@ install_missing() {
 }
 
 build() {
+    [ -d "$root/src/node_modules/jquery" ] || npm ci --prefix "$root/src" --no-audit --no-fund
     dotnet build "$root/src/App.vbproj" -nologo -v q
 }
 

@@ -1,3 +1,6 @@
+Imports OpenQA.Selenium
+Imports OpenQA.Selenium.Chrome
+Imports OpenQA.Selenium.Support.UI
 Imports Xunit
 
 ''' <summary>The page as a browser uses it, served by the site that the test command starts.</summary>
@@ -91,6 +94,29 @@ Public Class PageTests
         _page.Post("__EVENTTARGET", PageClient.Prefix & "btnRefreshReturn")
 
         Assert.Equal({"P-1", "P-2", "P-5"}, Listed())
+    End Sub
+
+    <Fact>
+    Public Sub CancelsEveryListedRequestInTheBrowser()
+        Dim objOptions As New ChromeOptions With {.BinaryLocation = "/usr/bin/chromium"}
+        objOptions.AddArguments("--headless", "--no-sandbox", "--disable-gpu", "--disable-quic", "--no-first-run", "--disable-background-networking",
+                                "--disable-component-update", "--disable-sync", "--user-data-dir=" & IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString()))
+        Using objDriver As New ChromeDriver(ChromeDriverService.CreateDefaultService("/usr/bin", "chromedriver"), objOptions)
+            Dim objWait As New WebDriverWait(objDriver, TimeSpan.FromSeconds(20))
+            objDriver.Navigate().GoToUrl(PageClient.Url)
+
+            objDriver.FindElement(By.Id("btnToolSearch")).Click()
+            objDriver.FindElement(By.CssSelector("[name$='$btnClearSearch']")).Click()
+            objDriver.FindElement(By.CssSelector("[name$='$ChkAll']")).Click()
+            objDriver.FindElement(By.CssSelector("[name$='$txtreason']")).SendKeys("Paid twice")
+            objDriver.FindElement(By.CssSelector("[name$='$DdlAuthority'] option[value='A1']")).Click()
+            objDriver.FindElement(By.CssSelector("[name$='$btnCancelRefund']")).Click()
+
+            objWait.Until(Function(d) d.FindElement(By.Id("divAlert")).Text = "Info: Data cancelled successfully")
+            Assert.Equal("", objDriver.FindElement(By.CssSelector("[name$='$txtSearchFromdate']")).GetAttribute("value"))
+        End Using
+        Assert.Equal(2L, Scalar("SELECT COUNT(*) FROM REFUNDREQMAST WHERE RRC_SLNO IN ('P-1', 'P-2') AND RFC_CANCEL = 'Y' AND RFC_APC_REASON = 'Paid twice | Authority : A1'"))
+        Assert.Equal("N", Scalar("SELECT RFC_CANCEL FROM REFUNDREQMAST WHERE RRC_SLNO = 'P-4'"))
     End Sub
 
 End Class

@@ -1,6 +1,7 @@
 <%@ Page Language="vb" AutoEventWireup="false" MasterPageFile="~/Billing/BillingHome.master"
     CodeFile="PendingBillRefund.aspx.vb" Inherits="Billing_PendingBillRefund" %>
 <asp:Content ID="content1" ContentPlaceHolderID="Masterhead" runat="server">
+    <script type="text/javascript" src="PendingBillRefund.js"></script>
 </asp:Content>
 <asp:Content ID="Content2" ContentPlaceHolderID="DoctorContentPlaceHolder" runat="server">
     <div>       
