@@ -96,4 +96,15 @@ Public Class DomainTests
         Assert.False(New GenFunction().ConvertToDate("2026-12-31", dtDate, "dd/MM/yyyy"))
     End Sub
 
+    <Fact>
+    Public Sub AddToLogFileAppendsTheMessageTheExceptionAndTheTexts()
+        Dim strFolder As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Logs")
+        If IO.Directory.Exists(strFolder) Then IO.Directory.Delete(strFolder, True)
+
+        Call New GenFunction().AddToLogFile("Method : LoadData", New InvalidOperationException("no connection"), "first text", "")
+
+        Dim strLog As String = IO.File.ReadAllText(IO.Directory.GetFiles(strFolder).Single())
+        Assert.Matches("^\d\d/\d\d/\d{4} \d\d:\d\d:\d\d Method : LoadData\r?\nSystem.InvalidOperationException: no connection\r?\nfirst text\r?\n$", strLog)
+    End Sub
+
 End Class
