@@ -9,7 +9,7 @@ Namespace Cylaza.Sysatro.CAS.Domain
         ''' other text comes back as typed.
         ''' </summary>
         Public Function PatientNumberConvert(ByVal strPatientNo As String) As String
-            If strPatientNo.Length < PatientNumberLength And strPatientNo.Length > 0 And strPatientNo.All(AddressOf Char.IsDigit) Then
+            If strPatientNo <> "" AndAlso strPatientNo.All(AddressOf Char.IsDigit) Then
                 Return strPatientNo.PadLeft(PatientNumberLength, "0"c)
             End If
             Return strPatientNo
