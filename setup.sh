@@ -57,8 +57,12 @@ start_site() {
     return 1
 }
 
+# stop_site: stops nginx and fastcgi-mono-server4 and returns once they have ended, freeing their ports.
 stop_site() {
+    local pids
+    pids=$(cat "$data/fastcgi.pid" "$data/nginx/nginx.pid" 2>/dev/null) || true
     [ -f "$data/nginx/nginx.pid" ] && nginx -p "$data/nginx/" -c "$root/nginx.conf" -s stop 2>/dev/null || true
     [ -f "$data/fastcgi.pid" ] && kill "$(cat "$data/fastcgi.pid")" 2>/dev/null || true
     rm -f "$data/fastcgi.pid"
+    for pid in $pids; do while kill -0 "$pid" 2>/dev/null; do sleep 0.1; done; done
 }
