@@ -107,6 +107,8 @@ Public Class PageTests
 
             objDriver.FindElement(By.Id("btnToolSearch")).Click()
             objDriver.FindElement(By.CssSelector("[name$='$btnClearSearch']")).Click()
+            objDriver.FindElement(By.CssSelector("[name$='$btnCancelRefund']")).Click()
+            objWait.Until(Function(d) d.FindElement(By.Id("divAlert")).Text = "Warning: Select an item for cancel")
             objDriver.FindElement(By.CssSelector("[name$='$ChkAll']")).Click()
             objDriver.FindElement(By.CssSelector("[name$='$txtreason']")).SendKeys("Paid twice")
             objDriver.FindElement(By.CssSelector("[name$='$DdlAuthority'] option[value='A1']")).Click()

@@ -7,6 +7,12 @@ function SetDatatable() {
     $('[name$="$btnCancelRefund"]').toggle($('[name$="$chkRefundCancel"]').length > 0);
 }
 
+// ASP.NET AJAX calls pageLoad after every full and partial load. The UpdatePanel's new content
+// hides the buttons again, so they are shown whenever the grid still lists rows.
+function pageLoad() {
+    if ($('[name$="$chkRefundCancel"]').length > 0) SetDatatable();
+}
+
 // Called after a missing-date warning.
 function ShowdatePicker() {
     $('.floatRight').show();
