@@ -57,7 +57,7 @@ Partial Class Billing_PendingBillRefund
             End If
 
             If txtSearchPatientName.Value.Trim() <> "" And txtSearchPatientName.Value.Trim().Length > 0 Then
-                strQry = strQry & " AND UPPER( PATIENT.PTC_PTNAME)  LIKE '" & txtSearchPatientName.Value.Trim().ToUpper().Replace("'", "") & "'  "
+                strQry = strQry & " AND UPPER( PATIENT.PTC_PTNAME)  LIKE '%" & txtSearchPatientName.Value.Trim().ToUpper().Replace("'", "''") & "%'  "
             End If
             If txtSearchFromdate.Value <> "" And txtSearchToDate.Value = "" Then
                 _genfun.RunScript(Me, "ShowError('Warning' , 'Please enter to date');", True)
@@ -125,7 +125,7 @@ Partial Class Billing_PendingBillRefund
                 End If
             Next
             If ischeck = False Then
-                _genfu.RunScript(Me, "ShowError('Warning','Select an item for cancel '); $('#DoctorContentPlaceHolder_rptpharmacy_chkReqClose_0').focus();", False)
+                _genfu.RunScript(Me, "ShowError('Warning','Select an item for cancel '); $('[name$=""$chkRefundCancel""]').first().focus();", False)
                 Exit Sub
             End If
 

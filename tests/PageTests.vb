@@ -46,8 +46,12 @@ Public Class PageTests
         Assert.Equal({"P-4", "P-2"}, Listed())
         Assert.Contains("value=""0000000102""", _page.Html)
 
-        _page.Post("txtSearchPatientID", "", "txtSearchPatientName", "asha", "__EVENTTARGET", PageClient.Prefix & "btnSearchPendBillRefund")
+        _page.Post("txtSearchPatientID", "", "txtSearchPatientName", "sh", "__EVENTTARGET", PageClient.Prefix & "btnSearchPendBillRefund")
         Assert.Equal({"P-1"}, Listed())
+
+        AddRequest("H1", "OP1", "P-6", "0000000106", "Mary D'Souza", Date.Today)
+        _page.Post("txtSearchPatientName", "mary d'souza", "__EVENTTARGET", PageClient.Prefix & "btnSearchPendBillRefund")
+        Assert.Equal({"P-6"}, Listed())
     End Sub
 
     <Theory>
