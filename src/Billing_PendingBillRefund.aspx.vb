@@ -14,8 +14,8 @@ Partial Class Billing_PendingBillRefund
 
         Try
             If Not Me.Page.IsPostBack Then
-                txtSearchFromdate.Value = New GenFunction().GetDateString(Date.Now, "dd/MM/yyyy")
-                txtSearchToDate.Value = New GenFunction().GetDateString(Date.Now, "dd/MM/yyyy")
+                txtSearchFromdate.Value = _genfun.GetDateString(Date.Now, "dd/MM/yyyy")
+                txtSearchToDate.Value = _genfun.GetDateString(Date.Now, "dd/MM/yyyy")
                 LoadData()
                 LoadAuthority(Session("HoCode"))
             End If
@@ -116,7 +116,6 @@ Partial Class Billing_PendingBillRefund
     Protected Sub btnCancelRefund_Click(sender As Object, e As EventArgs) Handles btnCancelRefund.Click
         Try
             Dim ischeck As Boolean = False
-            Dim _genfu As New GenFunction
             For i As Integer = 0 To rptBillrefund.Items.Count - 1
                 Dim ChkRefundReqCancel As HtmlInputCheckBox = CType(rptBillrefund.Items(i).FindControl("chkRefundCancel"), HtmlInputCheckBox)
                 If ChkRefundReqCancel.Checked = True Then
@@ -125,7 +124,7 @@ Partial Class Billing_PendingBillRefund
                 End If
             Next
             If ischeck = False Then
-                _genfu.RunScript(Me, "ShowError('Warning','Select an item for cancel '); $('[name$=""$chkRefundCancel""]').first().focus();", False)
+                _genfun.RunScript(Me, "ShowError('Warning','Select an item for cancel '); $('[name$=""$chkRefundCancel""]').first().focus();", False)
                 Exit Sub
             End If
 
@@ -135,9 +134,9 @@ Partial Class Billing_PendingBillRefund
                 hdnauthcode.Value = ""
                 DdlAuthority.SelectedIndex = 0
                 LoadData()
-                _genfu.RunScript(Me, "ShowError('Info','Data cancelled successfully')", False)
+                _genfun.RunScript(Me, "ShowError('Info','Data cancelled successfully')", False)
             Else
-                _genfu.RunScript(Me, "ShowError('Warning','Failed to cancel data')", False)
+                _genfun.RunScript(Me, "ShowError('Warning','Failed to cancel data')", False)
             End If
         Catch ex As Exception
             _genfun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " + ex.Message + " Exception Path : " + HttpContext.Current.Request.RawUrl, ex, "", "")
