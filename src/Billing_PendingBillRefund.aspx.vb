@@ -80,8 +80,7 @@ Partial Class Billing_PendingBillRefund
                     strQry = strQry & " AND  (REFUNDREQMAST.RFD_DATE) >=TO_DATE ('" & fromdate.ToString("dd/MM/yyyy 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "', 'dd/MM/yyyy hh24:mi:ss') AND  (REFUNDREQMAST.RFD_DATE) <=TO_DATE ('" & toDate.ToString("dd/MM/yyyy 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "', 'dd/MM/yyyy hh24:mi:ss')"
                 End If
             End If
-            Dim autostse As String = ""
-            autostse = objBill.RefundRequestStatus(outletcode)
+            Dim autostse As String = objBill.RefundRequestStatus(outletcode)
             If autostse = "R" Then
                 strQry = strQry & " AND REFUNDREQMAST.RFC_APPROVED='Y' "
             End If
@@ -146,13 +145,9 @@ Partial Class Billing_PendingBillRefund
     Private Function SavePendingMedicineDetails() As Boolean
 
         Try
-            Dim IntStatus As Boolean
             Dim lstItemUpdate As New List(Of BillingDto)
             Dim objCons As New BillingBLL
-            Dim dtTime As New Data.DataTable
             Dim strIpAddress As String
-            Dim dtstartTime As DateTime
-            strIpAddress = ""
             strIpAddress = _genfun.GetClientIPAddress()
             Dim ObjUser = Session("UserCode")
 
@@ -168,9 +163,7 @@ Partial Class Billing_PendingBillRefund
                 End If
             Next
             'Full selected Row  need to be updated
-            IntStatus = objCons.UpdateBillRefund(Session("HoCode"), strIpAddress, ObjUser, lstItemUpdate)
-
-            Return IntStatus
+            Return objCons.UpdateBillRefund(Session("HoCode"), strIpAddress, ObjUser, lstItemUpdate)
         Catch ex As Exception
             _genfun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " + ex.Message + " Exception Path : " + HttpContext.Current.Request.RawUrl, ex, "", "")
             _genfun.RunScript(Me, "ShowError('Error','Something went wrong');", False)
