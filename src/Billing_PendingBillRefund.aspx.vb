@@ -27,7 +27,7 @@ Partial Class Billing_PendingBillRefund
 
     Private Sub LoadData()
         Dim outletcode = Session("OutletCode")
-        Dim objOutlet As New SettingsBLL
+        Dim objSettings As New SettingsBLL
         Dim objHosSettings As New HospitalSettingsDto
         Dim objBill As New BillingBLL
         Dim strQry As String
@@ -48,7 +48,7 @@ Partial Class Billing_PendingBillRefund
         rptBillrefund.DataSource = Nothing
         rptBillrefund.DataBind()
         Try
-            objHosSettings = objOutlet.GetHospitalSettings()
+            objHosSettings = objSettings.GetHospitalSettings()
 
             If txtSearchPatientID.Value.Trim() <> "" And txtSearchPatientID.Value.Trim().Length > 0 Then
                 Dim ObjPatient As New PatientBLL
@@ -80,8 +80,8 @@ Partial Class Billing_PendingBillRefund
                     strQry = strQry & " AND  (REFUNDREQMAST.RFD_DATE) >=TO_DATE ('" & fromdate.ToString("dd/MM/yyyy 00:00:00", System.Globalization.CultureInfo.InvariantCulture) & "', 'dd/MM/yyyy hh24:mi:ss') AND  (REFUNDREQMAST.RFD_DATE) <=TO_DATE ('" & toDate.ToString("dd/MM/yyyy 23:59:59", System.Globalization.CultureInfo.InvariantCulture) & "', 'dd/MM/yyyy hh24:mi:ss')"
                 End If
             End If
-            Dim autostse As String = objBill.RefundRequestStatus(outletcode)
-            If autostse = "R" Then
+            Dim strRefundReqStatus As String = objBill.RefundRequestStatus(outletcode)
+            If strRefundReqStatus = "R" Then
                 strQry = strQry & " AND REFUNDREQMAST.RFC_APPROVED='Y' "
             End If
 
@@ -127,7 +127,7 @@ Partial Class Billing_PendingBillRefund
                 Exit Sub
             End If
 
-            If SavePendingMedicineDetails() Then
+            If SaveRefundCancellation() Then
                 txtreason.Text = ""
                 hdnreason.Value = ""
                 hdnauthcode.Value = ""
@@ -142,11 +142,11 @@ Partial Class Billing_PendingBillRefund
             _genfun.RunScript(Me, "ShowError('Warning','Failed to cancel data')", False)
         End Try
     End Sub
-    Private Function SavePendingMedicineDetails() As Boolean
+    Private Function SaveRefundCancellation() As Boolean
 
         Try
             Dim lstItemUpdate As New List(Of BillingDto)
-            Dim objCons As New BillingBLL
+            Dim objBill As New BillingBLL
             Dim strIpAddress As String
             strIpAddress = _genfun.GetClientIPAddress()
             Dim ObjUser = Session("UserCode")
@@ -163,17 +163,17 @@ Partial Class Billing_PendingBillRefund
                 End If
             Next
             'Full selected Row  need to be updated
-            Return objCons.UpdateBillRefund(Session("HoCode"), strIpAddress, ObjUser, lstItemUpdate)
+            Return objBill.UpdateBillRefund(Session("HoCode"), strIpAddress, ObjUser, lstItemUpdate)
         Catch ex As Exception
             _genfun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " + ex.Message + " Exception Path : " + HttpContext.Current.Request.RawUrl, ex, "", "")
             _genfun.RunScript(Me, "ShowError('Error','Something went wrong');", False)
             Return False
         End Try
     End Function
-    Private Sub LoadAuthority(ByVal usercode As String)
+    Private Sub LoadAuthority(ByVal hocode As String)
         Dim objBLL As New OPAdvanceBLL
         Dim dtAuth As New Data.DataTable
-        dtAuth = objBLL.GetDiscountAuthority(usercode)
+        dtAuth = objBLL.GetDiscountAuthority(hocode)
         DdlAuthority.DataSource = dtAuth
         DdlAuthority.DataTextField = "DAC_DESC"
         DdlAuthority.DataValueField = "DA_CODE"
